@@ -1,0 +1,34 @@
+Imports Xunit
+
+Public Class MVClientWSTests
+    Const Address As String = "http://127.0.0.1:18080/smartweb/teste/integra.asmx"
+
+    <Fact>
+    Public Sub WSAddressTakesAValidAddressAndKeepsItOnAnUnparseableOne()
+        Dim client As New Global.AlnoRa.MVClientWS
+        client.WSAddress = Address
+        Assert.Equal(Address, client.WSAddress)
+        Assert.ThrowsAny(Of Exception)(Sub() client.WSAddress = "http://127.0.0.1:porta/integra.asmx")
+        Assert.ThrowsAny(Of Exception)(Sub() client.WSAddress = Nothing)
+        Assert.Equal(Address, client.WSAddress)
+    End Sub
+
+    <Fact>
+    Public Sub SendMessageReturnsTheServiceReply()
+        Using IntegraStub.Start(Address & "/")
+            Dim client As New Global.AlnoRa.MVClientWS
+            client.WSAddress = Address
+            Assert.Equal("<retorno><pedido id=""7"">ok</pedido></retorno>", client.SendMessage("<pedido id=""7"">ok</pedido>"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendMessageReturnsTheErrorTextWithTheFaultMessage()
+        Using IntegraStub.Start(Address & "/")
+            Dim client As New Global.AlnoRa.MVClientWS
+            client.WSAddress = Address
+            Dim reply As String = client.SendMessage("<pedido>")
+            Assert.StartsWith("A chamada ao WS resulto em erro com a seguinte mensagem: O xml recebido e invalido: ", reply)
+        End Using
+    End Sub
+End Class
