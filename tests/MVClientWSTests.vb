@@ -15,20 +15,19 @@ Public Class MVClientWSTests
 
     <Fact>
     Public Sub SendMessageReturnsTheServiceReply()
-        Using IntegraStub.Start(Address & "/")
-            Dim client As New Global.AlnoRa.MVClientWS
-            client.WSAddress = Address
-            Assert.Equal("<retorno><pedido id=""7"">ok</pedido></retorno>", client.SendMessage("<pedido id=""7"">ok</pedido>"))
-        End Using
+        Assert.Equal("<retorno><pedido id=""7"">ok</pedido></retorno>", SendThroughStandIn("<pedido id=""7"">ok</pedido>"))
     End Sub
 
     <Fact>
     Public Sub SendMessageReturnsTheErrorTextWithTheFaultMessage()
+        Assert.StartsWith("A chamada ao WS resulto em erro com a seguinte mensagem: O xml recebido e invalido: ", SendThroughStandIn("<pedido>"))
+    End Sub
+
+    Private Function SendThroughStandIn(ByVal message As String) As String
         Using IntegraStub.Start(Address & "/")
             Dim client As New Global.AlnoRa.MVClientWS
             client.WSAddress = Address
-            Dim reply As String = client.SendMessage("<pedido>")
-            Assert.StartsWith("A chamada ao WS resulto em erro com a seguinte mensagem: O xml recebido e invalido: ", reply)
+            Return client.SendMessage(message)
         End Using
-    End Sub
+    End Function
 End Class
