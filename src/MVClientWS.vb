@@ -27,13 +27,14 @@ Public Class MVClientWS
             ' Throws on Nothing or an unparseable value before url is assigned, so the old address
             ' stays.
             Dim ub As New System.UriBuilder(Value)
-            url = Value
+            url = ub.Uri.AbsoluteUri
             Debug.Print("[MVClientWS.WSAddress] Exiting")
         End Set
     End Property
 #End Region
 #Region "Methods"
     Public Function SendMessage(ByVal text As String) As String
+        Dim client As Global.AlnoRa.AlnoRa.Interop.GARVEBEX.IntegraSoapClient = Nothing
         Try
             Debug.Print("[MVClientWS.SendMessage] Entering")
             Debug.Print(String.Format("[MVClientWS.SendMessage] URL: {0} {1} XML In: {2} ", url, vbNewLine, text))
@@ -41,11 +42,13 @@ Public Class MVClientWS
             Debug.Print("Usando 2 minutos de timeout")
             ' Bounds the whole request and reply; BasicHttpBinding defaults to one minute.
             basic.SendTimeout = New TimeSpan(0, 2, 0)
-            Dim client As New Global.AlnoRa.AlnoRa.Interop.GARVEBEX.IntegraSoapClient(basic, New EndpointAddress(url))
+            client = New Global.AlnoRa.AlnoRa.Interop.GARVEBEX.IntegraSoapClient(basic, New EndpointAddress(url))
             Dim xml As String = client.processar(text)
+            client.Close()
             Debug.Print(String.Format("[MVClientWS.SendMessage] XML Out: {0} ", xml))
             Return xml
         Catch ex As Exception
+            If client IsNot Nothing Then client.Abort()
             Debug.Print(String.Format("[MVClientWS.SendMessage] Erro na chamada ao WS: {0} ", ex.Message))
             Return "A chamada ao WS resulto em erro com a seguinte mensagem: " & ex.Message
         End Try
