@@ -34,7 +34,7 @@ Public Class MVClientWS
 #End Region
 #Region "Methods"
     Public Function SendMessage(ByVal text As String) As String
-        Dim client As Global.AlnoRa.AlnoRa.Interop.GARVEBEX.IntegraSoapClient = Nothing
+        Dim client As IntegraSoapClient = Nothing
         Try
             Debug.Print("[MVClientWS.SendMessage] Entering")
             Debug.Print(String.Format("[MVClientWS.SendMessage] URL: {0} {1} XML In: {2} ", url, vbNewLine, text))
@@ -42,7 +42,7 @@ Public Class MVClientWS
             Debug.Print("Usando 2 minutos de timeout")
             ' Bounds the whole request and reply; BasicHttpBinding defaults to one minute.
             basic.SendTimeout = New TimeSpan(0, 2, 0)
-            client = New Global.AlnoRa.AlnoRa.Interop.GARVEBEX.IntegraSoapClient(basic, New EndpointAddress(url))
+            client = New IntegraSoapClient(basic, New EndpointAddress(url))
             Dim xml As String = client.processar(text)
             client.Close()
             Debug.Print(String.Format("[MVClientWS.SendMessage] XML Out: {0} ", xml))
